@@ -8,6 +8,7 @@ Module ModFunction
     Public myPort As String = "3306"
     Public myUser As String = "dbuser"
     Public myPassword As String = "YOUR_DB_PASSWORD"
+    Public myDatabase As String = "hospital"
 
     ''' <summary>
     ''' Only the first eight characters are read. Shorter or non-date input throws and yields an
@@ -25,5 +26,28 @@ Module ModFunction
             End Try
         End If
         Return myDateT
+    End Function
+
+    ''' <summary>
+    ''' Asks the NHSO agent: a GET, or a POST of body as JSON, read into T.
+    ''' </summary>
+    Public Function CallAgent(Of T)(ByVal path As String, Optional ByVal body As Object = Nothing) As T
+        Using web As New Net.WebClient With {.Encoding = Text.Encoding.UTF8}
+            web.Headers(Net.HttpRequestHeader.ContentType) = "application/json"
+            Dim url As String = "http://localhost:8189" & path
+            Return JsonConvert.DeserializeObject(Of T)(If(body Is Nothing, web.DownloadString(url), web.UploadString(url, JsonConvert.SerializeObject(body))))
+        End Using
+    End Function
+
+    ''' <summary>
+    ''' The patient's HN for the card's pid, or "" when no row matches.
+    ''' </summary>
+    Public Function FindHN(ByVal cid As String) As String
+        Using conn As New MySqlConnection("server=" & myHost & ";port=" & myPort & ";user id=" & myUser & ";password=" & myPassword & ";database=" & myDatabase)
+            conn.Open()
+            Dim cmd As New MySqlCommand("SELECT hn FROM patient WHERE cid = @cid", conn)
+            cmd.Parameters.AddWithValue("@cid", cid)
+            Return "" & cmd.ExecuteScalar()
+        End Using
     End Function
 End Module
