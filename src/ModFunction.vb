@@ -1,5 +1,3 @@
-Imports MyAuthen.NHSOJsonAuthen
-Imports MySql.Data
 Imports MySql.Data.MySqlClient
 Imports Newtonsoft.Json
 
