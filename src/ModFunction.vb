@@ -12,13 +12,13 @@ Module ModFunction
     ''' Only the first eight characters are read. Shorter or non-date input throws and yields an
     ''' empty string. For example, "20240115" gives "15 Jan 2024" under an English culture.
     ''' </summary>
-    Public Function ThaidateBudh(ByVal strString As String) As String
+    Public Function ThaidateBudh(ByVal strDate As String) As String
         Dim myDateT As String = ""
-        If strString = "" Then
+        If strDate = "" Then
             myDateT = ""
         Else
             Try
-                myDateT = Date.ParseExact(strString.ToString.Substring(0, 4) & strString.ToString.Substring(4, 4), "yyyyMMdd", System.Globalization.CultureInfo.CurrentCulture).ToString("d MMM yyyy")
+                myDateT = Date.ParseExact(strDate.Substring(0, 4) & strDate.Substring(4, 4), "yyyyMMdd", System.Globalization.CultureInfo.CurrentCulture).ToString("d MMM yyyy")
             Catch ex As Exception
                 myDateT = ""
             End Try
